@@ -514,7 +514,6 @@ Namespace ASP
             Me.UpdatePanel1 = panel
             panel.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf Me.__BuildControl__control13))
             panel.ID = "UpdatePanel1"
-            CType(panel, IAttributeAccessor).SetAttribute("style", "height:50%;")
             Me.__BuildControl__control19(panel.Triggers)
             Return panel
         End Function
