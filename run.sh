@@ -55,6 +55,7 @@ http {
     server {
         listen 127.0.0.1:$PORT;
         root $ROOT/src;
+        location /App_Data { deny all; }
         location / {
             include /etc/nginx/fastcgi_params;
             fastcgi_param SCRIPT_FILENAME \$document_root\$fastcgi_script_name;
