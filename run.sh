@@ -35,6 +35,8 @@ if ! pg_ctlcluster "$PG_VERSION" main status >/dev/null 2>&1; then
     pg_ctlcluster "$PG_VERSION" main start
     pg_started=1
 fi
+# the tests read the sample data as it stands: they start from a new database
+[ "${1:-}" = test ] && su postgres -c "dropdb --if-exists itemsearch"
 if [ -z "$(su postgres -c "psql -tAc \"SELECT 1 FROM pg_database WHERE datname = 'itemsearch'\"")" ]; then
     su postgres -c "psql -qc \"CREATE ROLE itemsearch LOGIN PASSWORD 'itemsearch'\"" 2>/dev/null || true
     su postgres -c "createdb -O itemsearch itemsearch"

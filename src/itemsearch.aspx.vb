@@ -180,7 +180,7 @@ Partial Class PharmacyStore_ItemSearch
                 objMfDetails.AppendLine("</td>")
                 objMfDetails.AppendLine("<td style='font-weight:bold;text-align:left;white-space: initial;vertical-align: middle;'>")
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("ITC_DESC")) Then
-                    objMfDetails.AppendLine(StrConv(Trim(dtMfDetails.Rows(0).Item("ITC_DESC")), VbStrConv.ProperCase))
+                    objMfDetails.AppendLine(HttpUtility.HtmlEncode(StrConv(Trim(dtMfDetails.Rows(0).Item("ITC_DESC")), VbStrConv.ProperCase)))
 
                     If Not IsDBNull(dtMfDetails.Rows(0).Item("LastPurchaseRate")) Then
                         objMfDetails.AppendLine("   <input type='hidden' id='hdnLastPurchaseRate' value='" & Val(Trim(dtMfDetails.Rows(0).Item("LastPurchaseRate"))) & "' />")
@@ -219,8 +219,8 @@ Partial Class PharmacyStore_ItemSearch
                 objMfDetails.AppendLine("</td>")
                 objMfDetails.AppendLine("<td style='font-weight:bold;text-align:left;white-space: normal; word-break: break-all;vertical-align: middle;'>")
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("ITC_ALIAS")) Then
-                    objMfDetails.AppendLine(StrConv(Trim(dtMfDetails.Rows(0).Item("ITC_ALIAS")), VbStrConv.ProperCase))
-                    objMfDetails.AppendLine("   <input type='hidden' id='hdnItemAlias' value='" & StrConv(Trim(dtMfDetails.Rows(0).Item("ITC_ALIAS")), VbStrConv.ProperCase) & "' />")
+                    objMfDetails.AppendLine(HttpUtility.HtmlEncode(StrConv(Trim(dtMfDetails.Rows(0).Item("ITC_ALIAS")), VbStrConv.ProperCase)))
+                    objMfDetails.AppendLine("   <input type='hidden' id='hdnItemAlias' value='" & HttpUtility.HtmlEncode(StrConv(Trim(dtMfDetails.Rows(0).Item("ITC_ALIAS")), VbStrConv.ProperCase)) & "' />")
                 Else
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnItemAlias' value='' />")
                 End If
@@ -264,7 +264,7 @@ Partial Class PharmacyStore_ItemSearch
                 objMfDetails.AppendLine("</td>")
                 objMfDetails.AppendLine("<td style='font-weight:bold;text-align:left;white-space: normal; word-break: break-all;vertical-align: middle;'>")
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("MFC_DESC")) Then
-                    objMfDetails.AppendLine(StrConv(Trim(dtMfDetails.Rows(0).Item("MFC_DESC")), VbStrConv.ProperCase))
+                    objMfDetails.AppendLine(HttpUtility.HtmlEncode(StrConv(Trim(dtMfDetails.Rows(0).Item("MFC_DESC")), VbStrConv.ProperCase)))
                 End If
                 objMfDetails.AppendLine("</td>")
                 objMfDetails.AppendLine("</tr>")
@@ -317,7 +317,7 @@ Partial Class PharmacyStore_ItemSearch
                 objMfDetails.AppendLine("</td>")
                 objMfDetails.AppendLine("<td style='font-weight:bold;text-align:left;white-space: normal; word-break: break-all;vertical-align: middle;'>")
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("MCC_DESC")) Then
-                    objMfDetails.AppendLine(StrConv(Trim(dtMfDetails.Rows(0).Item("MCC_DESC")), VbStrConv.ProperCase))
+                    objMfDetails.AppendLine(HttpUtility.HtmlEncode(StrConv(Trim(dtMfDetails.Rows(0).Item("MCC_DESC")), VbStrConv.ProperCase)))
                 End If
                 objMfDetails.AppendLine("</td>")
                 objMfDetails.AppendLine("</tr>")

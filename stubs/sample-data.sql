@@ -7,7 +7,7 @@ INSERT INTO pharmacy VALUES ('PH1', 'OP PHARMACY', 'HO1'), ('PH2', 'RIVERSIDE PH
 INSERT INTO medcategory VALUES ('MC1', 'TABLETS', 'TAB', 'Y'), ('MC2', 'SYRUPS', 'SYP', 'Y');
 INSERT INTO medgroup VALUES ('MG1', 'ANALGESICS'), ('MG2', 'ANTIBIOTICS');
 INSERT INTO medgencomb VALUES ('CM1', 'PARACETAMOL'), ('CM2', 'AMOXICILLIN');
-INSERT INTO medmanuf VALUES ('MF1', 'SUNRISE PHARMA'), ('MF2', 'NORTHWIND LABS');
+INSERT INTO medmanuf VALUES ('MF1', 'SUNRISE PHARMA'), ('MF2', 'NORTHWIND LABS'), ('MF3', 'O''NEIL & SONS');
 INSERT INTO medtype VALUES ('MT1', 'DRUG');
 INSERT INTO medunit VALUES ('UN1', 'STRIP', 'STP'), ('UN2', 'BOTTLE', 'BTL');
 INSERT INTO medtax VALUES ('TX1', 'GST 12%', 6, 6);
@@ -18,7 +18,8 @@ VALUES ('IT001', 'PARACET 500 TABLET', 'PCM500', 'MC1', 'MG1', 'CM1', 'MF1', 'MT
        ('IT002', 'PARACET SYRUP 60ML', 'PCMSYP', 'MC2', 'MG1', 'CM1', 'MF1', 'MT1', 'UN2', 'TX1', '1', '1', '0', 10, 42.00, 42.00, 1, 1, 0),
        ('IT003', 'AMOXY 250 CAPSULE', 'AMX250', 'MC1', 'MG2', 'CM2', 'MF2', 'MT1', 'UN1', 'TX1', '1', '1', '0', 12, 68.00, 70.00, 10, 1, 10),
        ('IT004', 'AMOXY DRY SYRUP', 'AMXDS', 'MC2', 'MG2', 'CM2', 'MF2', 'MT1', 'UN2', 'TX1', '1', '1', '0', 12, 55.00, 55.00, 1, 1, 0),
-       ('IT005', 'PARACET 650 TABLET', 'PCM650', 'MC1', 'MG1', 'CM1', 'MF2', 'MT1', 'UN1', 'TX1', '1', '1', '0', 10, 30.00, 30.00, 10, 1, 10);
+       ('IT005', 'PARACET 650 TABLET', 'PCM650', 'MC1', 'MG1', 'CM1', 'MF2', 'MT1', 'UN1', 'TX1', '1', '1', '0', 10, 30.00, 30.00, 10, 1, 10),
+       ('IT006', 'CHILDREN''S COUGH LOZENGES', 'CCL', 'MC1', NULL, NULL, 'MF3', 'MT1', 'UN1', 'TX1', '1', '1', '0', 10, 45.00, 45.00, 10, 1, 0);
 INSERT INTO pstbarcode VALUES ('8901000000011', 'IT001'), ('8901000000028', 'IT002'), ('8901000000035', 'IT003'),
                               ('8901000000042', 'IT004'), ('8901000000059', 'IT005');
 

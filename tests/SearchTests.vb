@@ -1,3 +1,5 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
 Imports Xunit
 
 Public Class SearchTests
@@ -10,6 +12,13 @@ Public Class SearchTests
         Assert.Contains("title='PARACET 500 TABLET'", answer)
         Assert.Contains("$('#trDetails').css('display','');", answer)
         Assert.Contains("clickfirstrow();", answer)
+    End Sub
+
+    <Fact>
+    Public Sub NamesWithQuotesKeepTheRowsMarkup()
+        Dim answer As String = PostBack(SignedIn(), "", "BTNfilterData", New Dictionary(Of String, String) From {{"txtItemData", "LOZENGES"}})
+        Dim name As Match = Regex.Match(answer, "id='txtItemName' value='([^']*)'")
+        Assert.Equal("CHILDREN'S COUGH LOZENGES", WebUtility.HtmlDecode(name.Groups(1).Value))
     End Sub
 
     <Fact>
