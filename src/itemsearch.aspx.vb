@@ -850,7 +850,7 @@ Partial Class PharmacyStore_ItemSearch
 
     Private Function validateData() As Boolean
         validateData = True
-        If Len(Trim(txtItemData.Value)) <= 0 And Len(Trim(txtItemCategory.Value)) <= 0 And Len(Trim(txtItemGroup.Value)) <= 0 And Len(Trim(txtItemgeneric.Value)) <= 0 And Len(Trim(txtItemManufacturer.Value)) <= 0 Then
+        If Len(Trim(txtItemData.Value)) <= 0 And Len(Trim(txtBarCode.Value)) <= 0 And Len(Trim(txtItemCategory.Value)) <= 0 And Len(Trim(txtItemGroup.Value)) <= 0 And Len(Trim(txtItemgeneric.Value)) <= 0 And Len(Trim(txtItemManufacturer.Value)) <= 0 Then
             rptItemwiseSearch.DataSource = New DataTable
             rptItemwiseSearch.DataBind()
             objGenFun.RunScript(Me, "ShowError('Warning','Please enter atleast one search criteria');", True)

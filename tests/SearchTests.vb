@@ -23,7 +23,7 @@ Public Class SearchTests
 
     <Fact>
     Public Sub SearchWithNoCriterionWarns()
-        Dim answer As String = PostBack(SignedIn(), "", "BTNfilterData", New Dictionary(Of String, String) From {{"txtBarCode", "8901000000011"}})
+        Dim answer As String = PostBack(SignedIn(), "", "BTNfilterData", New Dictionary(Of String, String))
         Assert.Contains("ShowError('Warning','Please enter atleast one search criteria');", answer)
         Assert.Empty(ResultRows(answer))
     End Sub
@@ -55,9 +55,7 @@ Public Class SearchTests
     <InlineData("txtItemManufacturer", "NORTHWIND", "IT003 IT004 IT005")>
     <InlineData("txtBarCode", "8901000000028", "IT002")>
     Public Sub EachCriterionFilters(ByVal field As String, ByVal text As String, ByVal expected As String)
-        Dim criteria As New List(Of String) From {field, text}
-        If field = "txtBarCode" Then criteria.AddRange({"txtItemData", "PARACET"})
-        Assert.Equal(expected, String.Join(" ", Search(SignedIn(), "", criteria.ToArray()).Keys))
+        Assert.Equal(expected, String.Join(" ", Search(SignedIn(), "", field, text).Keys))
     End Sub
 
     <Theory>
