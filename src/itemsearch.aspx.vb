@@ -203,7 +203,7 @@ Partial Class PharmacyStore_ItemSearch
 
                     If Not IsDBNull(dtMfDetails.Rows(0).Item("ORIGINALMRP")) Then
                         objMfDetails.AppendLine("   <input type='hidden' id='hdnORIGINALMRP' value='" & _
-                                                IIf(Val(Trim(dtMfDetails.Rows(0).Item("ORIGINALMRP"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("MRP")))) & "' />")
+                                                IIf(Val(Trim(dtMfDetails.Rows(0).Item("ORIGINALMRP"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("ORIGINALMRP")))) & "' />")
                     Else
                         objMfDetails.AppendLine("   <input type='hidden' id='hdnORIGINALMRP' value='' />")
                     End If
@@ -231,25 +231,25 @@ Partial Class PharmacyStore_ItemSearch
                 End If
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("ITC_MRPTYPE")) Then
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnMrpType' value='" & _
-                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITC_MRPTYPE"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("MRP")))) & "' />")
+                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITC_MRPTYPE"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("ITC_MRPTYPE")))) & "' />")
                 Else
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnMrpType' value='' />")
                 End If
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("ITC_PURTYPE")) Then
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnPurchaseType' value='" & _
-                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITC_PURTYPE"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("MRP")))) & "' />")
+                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITC_PURTYPE"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("ITC_PURTYPE")))) & "' />")
                 Else
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnPurchaseType' value='' />")
                 End If
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("ITC_FRETYPE")) Then
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnFreeType' value='" & _
-                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITC_FRETYPE"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("MRP")))) & "' />")
+                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITC_FRETYPE"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("ITC_FRETYPE")))) & "' />")
                 Else
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnFreeType' value='' />")
                 End If
                 If Not IsDBNull(dtMfDetails.Rows(0).Item("ITN_MRP")) Then
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnPureMrp' value='" & _
-                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITN_MRP"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("MRP")))) & "' />")
+                                            IIf(Val(Trim(dtMfDetails.Rows(0).Item("ITN_MRP"))) = 0, "", Val(Trim(dtMfDetails.Rows(0).Item("ITN_MRP")))) & "' />")
                 Else
                     objMfDetails.AppendLine("   <input type='hidden' id='hdnPureMrp' value='' />")
                 End If

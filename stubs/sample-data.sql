@@ -14,7 +14,7 @@ INSERT INTO medtax VALUES ('TX1', 'GST 12%', 6, 6);
 
 INSERT INTO meddesc (it_code, itc_desc, itc_alias, mc_code, mg_code, cm_code, mf_code, mt_code, un_code, tx_code,
                      itc_purtype, itc_mrptype, itc_fretype, itn_margin, itn_mrp, itn_originalmrp, itn_strip, itn_pack, itn_breakqty)
-VALUES ('IT001', 'PARACET 500 TABLET', 'PCM500', 'MC1', 'MG1', 'CM1', 'MF1', 'MT1', 'UN1', 'TX1', '1', '1', '0', 10, 25.50, 25.50, 10, 1, 10),
+VALUES ('IT001', 'PARACET 500 TABLET', 'PCM500', 'MC1', 'MG1', 'CM1', 'MF1', 'MT1', 'UN1', 'TX1', '1', '1', '0', 10, 25.50, 27.00, 10, 1, 10),
        ('IT002', 'PARACET SYRUP 60ML', 'PCMSYP', 'MC2', 'MG1', 'CM1', 'MF1', 'MT1', 'UN2', 'TX1', '1', '1', '0', 10, 42.00, 42.00, 1, 1, 0),
        ('IT003', 'AMOXY 250 CAPSULE', 'AMX250', 'MC1', 'MG2', 'CM2', 'MF2', 'MT1', 'UN1', 'TX1', '1', '1', '0', 12, 68.00, 70.00, 10, 1, 10),
        ('IT004', 'AMOXY DRY SYRUP', 'AMXDS', 'MC2', 'MG2', 'CM2', 'MF2', 'MT1', 'UN2', 'TX1', '1', '1', '0', 12, 55.00, 55.00, 1, 1, 0),

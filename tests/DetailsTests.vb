@@ -15,6 +15,8 @@ Public Class DetailsTests
         Assert.Contains("id='hdnLastPurchaseRate' value='1.8'", info)
         Assert.Contains("id='hdnLastSaleRate' value='2.1'", info)
         Assert.Contains("id='hdnTotalStock' value='110'", info)
+        Assert.Contains("id='hdnORIGINALMRP' value='27'", info)
+        Assert.Contains("id='hdnMrpType' value='1'", info)
     End Sub
 
     <Fact>
