@@ -447,7 +447,7 @@ Partial Class PharmacyStore_ItemSearch
                         End If
                     End If
                 Else
-                    objMfDetails.AppendLine("<span style='color:red;font-weight:normal;'>Not Available</span")
+                    objMfDetails.AppendLine("<span style='color:red;font-weight:normal;'></span")
                 End If
 
                 objMfDetails.AppendLine("<tr style='height:20px;'>")
@@ -460,7 +460,7 @@ Partial Class PharmacyStore_ItemSearch
                 If dtLastPurchaseDate <> Nothing Then
                     objMfDetails.AppendLine(objGenfunc.GetDateString(dtLastPurchaseDate, "dd/MM/yyyy"))
                 Else
-                    objMfDetails.AppendLine("<span style='color:red;font-weight:normal;'></span")
+                    objMfDetails.AppendLine("<span style='color:red;font-weight:normal;'>Not Available</span")
                 End If
                 objMfDetails.AppendLine("</td>")
                 objMfDetails.AppendLine("</tr>")
