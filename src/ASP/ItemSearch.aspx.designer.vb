@@ -333,11 +333,11 @@ Namespace ASP
             literal.SetStaticString(37, vbCrLf & "                                        </td>" & vbCrLf & "                                        <td style=""width: 10%;"" title='")
             literal.SetStaticString(38, "'>" & vbCrLf & "                                            ")
             literal.SetStaticString(39, vbCrLf & "                                            ")
-            AddHandler literal.DataBinding, AddressOf Me.__DataBind__control16
+            AddHandler literal.DataBinding, AddressOf Me.__DataBinding__control16
             Return literal
         End Function
 
-        Public Sub __DataBind__control16(ByVal sender As Object, ByVal e As EventArgs)
+        Public Sub __DataBinding__control16(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             Dim Container As RepeaterItem = CType(target.BindingContainer, RepeaterItem)
             target.SetDataBoundString(0, Convert.ToString(Container.ItemIndex + 1, CultureInfo.CurrentCulture))
