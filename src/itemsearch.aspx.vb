@@ -15,17 +15,17 @@ Partial Class PharmacyStore_ItemSearch
                 rptItemwiseSearch.DataSource = New DataTable
                 rptItemwiseSearch.DataBind()
                 If Len(Trim(Request("details"))) > 0 Then
-                    hdnDetailsRequired.Value = Trim(Request("details")).ToString()
+                    hdnDetailsRequired.Value = Trim(Request("details"))
                 Else
                     hdnDetailsRequired.Value = "n"
                 End If
                 If Len(Trim(Request("HideValue"))) > 0 Then
-                    hdnHideRate.Value = Trim(Request("HideValue")).ToString()
+                    hdnHideRate.Value = Trim(Request("HideValue"))
                 Else
                     hdnHideRate.Value = "N"
                 End If
                 If Len(Trim(Request("itemcode"))) > 0 Then
-                    hdnItemRequested.Value = Trim(Request("itemcode")).ToString()
+                    hdnItemRequested.Value = Trim(Request("itemcode"))
                 Else
                     hdnItemRequested.Value = ""
                 End If
@@ -59,7 +59,6 @@ Partial Class PharmacyStore_ItemSearch
                 End If
             End If
         Catch ex As Exception
-            Dim objGenFun As GenFunction = New GenFunction()
             objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl(), ex, "", "")
         End Try
     End Sub
