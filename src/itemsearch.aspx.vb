@@ -362,11 +362,9 @@ Partial Class PharmacyStore_ItemSearch
                 objMfDetails.AppendLine("</tr>")
 
                 Dim strExpiry As String = ""
-                Dim strExpiryStatus As String = ""
                 Dim dtExpiryDateDetails As DataTable = New DataTable
                 Dim dtInnerExpiryDateDetails As DataTable = New DataTable
 
-                Dim strTotalStock As String = ""
 
                 Dim objGenfunc As New GenFunction
                 Dim dtSelectedDate As Date
@@ -560,7 +558,6 @@ Partial Class PharmacyStore_ItemSearch
         Dim result As String = ""
         Dim dtMfDetails As DataTable = New DataTable
         Dim objMfDetails As New StringBuilder
-        Dim strTotalStock As String = ""
         Dim objGenfunc As New GenFunction
         Dim dtSuppplierDetails As DataTable = New DataTable
 
@@ -627,11 +624,9 @@ Partial Class PharmacyStore_ItemSearch
         Dim result As String = ""
         Dim dtMfDetails As DataTable = New DataTable
         Dim objMfDetails As New StringBuilder
-        Dim strConversionType As String = ""
         Dim objGenfunc As New GenFunction
         Try
             Dim ItemwisesearchBLL As New ItemWiseSearchBLL
-            Dim turnedZeroToNa As Boolean = False
             objMfDetails.AppendLine("<table style='width: 100%;' class='RulledTable'>")
             objMfDetails.AppendLine("<tr style='height:20px;'>")
             objMfDetails.AppendLine("<td nowrap style='text-align:left;vertical-align: middle;white-space:initial;'>")
