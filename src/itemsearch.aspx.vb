@@ -162,9 +162,9 @@ Partial Class PharmacyStore_ItemSearch
         Dim result As String = ""
         Dim dtMfDetails As DataTable = New DataTable
         Dim objMfDetails As New StringBuilder
-        Dim ItemwisesearchBLL As New ItemWiseSearchBLL
+        Dim objItemwisesearchBLL As New ItemWiseSearchBLL
         Try
-            dtMfDetails = ItemwisesearchBLL.GetManfacturingDetailsWithItemCode(Trim(itemcode))
+            dtMfDetails = objItemwisesearchBLL.GetManfacturingDetailsWithItemCode(Trim(itemcode))
             objMfDetails.AppendLine("<table style='width: 100%;' class='RulledTable'>")
 
             objMfDetails.AppendLine("<tr style='height:20px;'>")
@@ -368,7 +368,7 @@ Partial Class PharmacyStore_ItemSearch
 
                 Dim objGenfunc As New GenFunction
                 Dim dtSelectedDate As Date
-                dtExpiryDateDetails = ItemwisesearchBLL.GetBaseDateDetails(Trim(itemcode), Trim(Current.Session("HoCode")))
+                dtExpiryDateDetails = objItemwisesearchBLL.GetBaseDateDetails(Trim(itemcode), Trim(Current.Session("HoCode")))
                 If dtExpiryDateDetails.Rows.Count() > 0 Then
                     Dim dtTempExpiryDateOne As Date
                     Dim dtTempExpiryDateTwo As Date
@@ -559,29 +559,29 @@ Partial Class PharmacyStore_ItemSearch
         Dim dtMfDetails As DataTable = New DataTable
         Dim objMfDetails As New StringBuilder
         Dim objGenfunc As New GenFunction
-        Dim dtSuppplierDetails As DataTable = New DataTable
+        Dim dtSupplierDetails As DataTable = New DataTable
 
         Try
-            Dim ItemwisesearchBLL As New ItemWiseSearchBLL
+            Dim objItemwisesearchBLL As New ItemWiseSearchBLL
 
-            dtMfDetails = ItemwisesearchBLL.GetBaseDateDetails(Trim(itemcode), Trim(Current.Session("HoCode")))
+            dtMfDetails = objItemwisesearchBLL.GetBaseDateDetails(Trim(itemcode), Trim(Current.Session("HoCode")))
             objMfDetails.AppendLine("<table style='width: 100%;' class='RulledTable'>")
             If dtMfDetails.Rows.Count > 0 Then
                 If dtMfDetails.Select("INFODESC='SUPPLIER'").Count > 0 Then
-                    dtSuppplierDetails = New DataTable
-                    dtSuppplierDetails = dtMfDetails.Select("INFODESC='SUPPLIER'").CopyToDataTable
-                    If dtSuppplierDetails.Rows.Count > 0 Then
+                    dtSupplierDetails = New DataTable
+                    dtSupplierDetails = dtMfDetails.Select("INFODESC='SUPPLIER'").CopyToDataTable
+                    If dtSupplierDetails.Rows.Count > 0 Then
                         objMfDetails.AppendLine("<tr style='height:20px;'>")
                         objMfDetails.AppendLine("<td colspan='3' nowrap style='text-align:left;vertical-align: middle;'>")
                         objMfDetails.AppendLine("<table style='width: 100%;'>")
-                        For index As Integer = 0 To dtSuppplierDetails.Rows.Count - 1
-                            If Not IsDBNull(dtSuppplierDetails.Rows(index).Item("FILTEREDINFO")) Then
+                        For index As Integer = 0 To dtSupplierDetails.Rows.Count - 1
+                            If Not IsDBNull(dtSupplierDetails.Rows(index).Item("FILTEREDINFO")) Then
                                 objMfDetails.AppendLine("<tr style='height:20px;'>")
                                 objMfDetails.AppendLine("<td nowrap style='text-align:left;vertical-align: middle;width:5px !important;'>")
                                 objMfDetails.AppendLine("" & (index + 1).ToString() & ". ")
                                 objMfDetails.AppendLine("</td>")
                                 objMfDetails.AppendLine("<td style='text-align:left;white-space: normal; word-break: break-all;vertical-align: middle;'>")
-                                objMfDetails.AppendLine(StrConv(Trim(dtSuppplierDetails.Rows(index).Item("FILTEREDINFO")), VbStrConv.ProperCase))
+                                objMfDetails.AppendLine(StrConv(Trim(dtSupplierDetails.Rows(index).Item("FILTEREDINFO")), VbStrConv.ProperCase))
                                 objMfDetails.AppendLine("</td>")
                                 objMfDetails.AppendLine("</tr>")
                             End If
@@ -626,7 +626,7 @@ Partial Class PharmacyStore_ItemSearch
         Dim objMfDetails As New StringBuilder
         Dim objGenfunc As New GenFunction
         Try
-            Dim ItemwisesearchBLL As New ItemWiseSearchBLL
+            Dim objItemwisesearchBLL As New ItemWiseSearchBLL
             objMfDetails.AppendLine("<table style='width: 100%;' class='RulledTable'>")
             objMfDetails.AppendLine("<tr style='height:20px;'>")
             objMfDetails.AppendLine("<td nowrap style='text-align:left;vertical-align: middle;white-space:initial;'>")
@@ -671,7 +671,7 @@ Partial Class PharmacyStore_ItemSearch
             objMfDetails.AppendLine("<span id='spnTotalStock'></span")
             objMfDetails.AppendLine("</td>")
             objMfDetails.AppendLine("</tr>")
-            dtMfDetails = ItemwisesearchBLL.GetMaxMinReorderStocks(Trim(itemcode), Trim(Current.Session("StoreCounter")), "")
+            dtMfDetails = objItemwisesearchBLL.GetMaxMinReorderStocks(Trim(itemcode), Trim(Current.Session("StoreCounter")), "")
             If dtMfDetails.Rows.Count > 0 Then
                 objMfDetails.AppendLine("<tr style='height:10px;'>")
                 objMfDetails.AppendLine("<td colspan='3' nowrap style='text-align:left;vertical-align: middle;border-bottom: 1px solid #ccc;padding-bottom:5px;'>")
@@ -773,9 +773,9 @@ Partial Class PharmacyStore_ItemSearch
         Dim objGenfunc As New GenFunction
         Try
 
-            Dim ItemwisesearchBLL As New ItemWiseSearchBLL
+            Dim objItemwisesearchBLL As New ItemWiseSearchBLL
 
-            dtMfDetails = ItemwisesearchBLL.GetStockDetails(Trim(itemcode), Trim(Current.Session("HoCode")))
+            dtMfDetails = objItemwisesearchBLL.GetStockDetails(Trim(itemcode), Trim(Current.Session("HoCode")))
             objMfDetails.AppendLine("<table style='width: 100%;' class='RulledTable'>")
             If dtMfDetails.Rows.Count > 0 Then
 
