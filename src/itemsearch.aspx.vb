@@ -365,7 +365,6 @@ Partial Class PharmacyStore_ItemSearch
                 Dim dtExpiryDateDetails As DataTable = New DataTable
                 Dim dtInnerExpiryDateDetails As DataTable = New DataTable
 
-
                 Dim objGenfunc As New GenFunction
                 Dim dtSelectedDate As Date
                 dtExpiryDateDetails = objItemwisesearchBLL.GetBaseDateDetails(Trim(itemcode), Trim(Current.Session("HoCode")))
